@@ -1,0 +1,11 @@
+namespace Lorsavel {
+    /// <summary>
+    /// Main has an empty body, so running the program does nothing.
+    /// </summary>
+    internal sealed class Module1 {
+        // Methods
+        public static void Main() {
+            
+        }
+    }
+}
