@@ -71,6 +71,7 @@ Public Class frmConnectToCompany
                 Me.Cursor = Cursors.Default
                 CheckCompanyStatus()
                 StatusBar_SetMessage("Verify License...", MsgType.MsgInfo, 5000)
+                VerifyLicenseNew()
                 Me.Close()
 
             End If

@@ -50,7 +50,7 @@ Public Class frmUdoMigration
         Dim oLoader As New Loaders
         Try
             Dim oDt As DataTable
-            oDt = oLoader.GetExcelSheets(ExcelConnStrings.ExcelVer.V_2007_2010, txtFile.Text, True).Data
+            oDt = oLoader.GetExcelSheets(ExcelConnStrings.ExcelVer.Excel12, txtFile.Text, True).Data
 
             cmbSheetName.DataSource = oDt
             cmbSheetName.DisplayMember = "TABLE_NAME"

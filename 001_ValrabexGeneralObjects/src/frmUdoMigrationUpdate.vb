@@ -52,7 +52,7 @@ Public Class frmUdoMigrationUpdate
         Dim sLoad As New Lorsavel.Loaders
 
         Try
-            Dim dt As DataTable = sLoad.GetExcelSheets(Lorsavel.ExcelConnStrings.ExcelVer.Excel2007, txtFile.Text, True).Data
+            Dim dt As DataTable = sLoad.GetExcelSheets(Lorsavel.ExcelConnStrings.ExcelVer.Excel12, txtFile.Text, True).Data
 
             cmbSheetName.DataSource = dt
             cmbSheetName.DisplayMember = "TABLE_NAME"

@@ -56,7 +56,7 @@ Public Class frmUdtMigration
         Dim oEx As New Lorsavel.Loaders
 
         Try
-            Dim oSheets As DataTable = oEx.GetExcelSheets(ExcelVer.Xlsx, txtFile.Text, True).Data
+            Dim oSheets As DataTable = oEx.GetExcelSheets(ExcelVer.Excel12, txtFile.Text, True).Data
 
             cmbSheetName.DataSource = oSheets
             cmbSheetName.DisplayMember = "TABLE_NAME"

@@ -4,7 +4,7 @@ Imports Lorsavel.ExcelConnStrings
 Module mainModule
 
     Public oCompany As New SAPbobsCOM.Company
-    Public DbRes As System.Resources.ResourceManager
+    Public DbRes As New System.Resources.ResourceManager("SqlServer", GetType(mainModule).Assembly)
     Public oCmpSrv As SAPbobsCOM.CompanyService
     Public oMainForm As mainForm
 
