@@ -99,11 +99,17 @@ namespace SAPbobsCOM {
         internal int Execute(string sql, params object[] values) => Command(sql, values).ExecuteNonQuery();
 
         /// <summary>A table name or field name as an SQL identifier.</summary>
-        internal static string Name(string identifier) => "\"" + identifier.Replace("\"", "\"\"") + "\"";
+        private static string Name(string identifier) => "\"" + identifier.Replace("\"", "\"\"") + "\"";
 
         internal void Insert(string table, IDictionary<string, object> values) =>
             Execute("INSERT INTO " + Name("@" + table) + " (" + string.Join(", ", values.Keys.Select(Name)) +
                     ") VALUES (" + string.Join(", ", values.Keys.Select((k, i) => "$p" + i)) + ")", values.Values.ToArray());
+
+        /// <summary>The rows of the table "@" + table whose Code is code, in the given order if any.</summary>
+        internal DataTable RowsByCode(string table, object code, string orderBy = null) =>
+            Query("SELECT * FROM " + Name("@" + table) + " WHERE Code = $p0" + (orderBy == null ? "" : " ORDER BY " + Name(orderBy)), code);
+
+        internal int DeleteByCode(string table, object code) => Execute("DELETE FROM " + Name("@" + table) + " WHERE Code = $p0", code);
 
         /// <summary>Runs the statements as one transaction.</summary>
         internal void InTransaction(Action work) {
@@ -217,7 +223,7 @@ namespace SAPbobsCOM {
         }
 
         public bool GetByKey(string code) {
-            var rows = _company.Query("SELECT * FROM " + Company.Name("@" + _table) + " WHERE Code = $p0", code);
+            var rows = _company.RowsByCode(_table, code);
             if (rows.Rows.Count == 0) {
                 _company.Fail(-2028, "No matching records found");
                 return false;
@@ -233,7 +239,7 @@ namespace SAPbobsCOM {
 
         public int Remove() {
             try {
-                if (_company.Execute("DELETE FROM " + Company.Name("@" + _table) + " WHERE Code = $p0", Code) == 0)
+                if (_company.DeleteByCode(_table, Code) == 0)
                     return _company.Fail(-2028, "No matching records found");
                 return 0;
             } catch (Exception ex) {

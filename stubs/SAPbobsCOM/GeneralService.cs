@@ -39,11 +39,11 @@ namespace SAPbobsCOM {
 
         public GeneralData GetByParams(GeneralDataParams generalDataParams) {
             var code = generalDataParams.Code;
-            var header = _company.Query("SELECT * FROM " + Company.Name("@" + _table) + " WHERE Code = $p0", code);
+            var header = _company.RowsByCode(_table, code);
             if (header.Rows.Count == 0) throw NotFound(code);
             var data = new GeneralData(_company, _table, _children).Load(header.Rows[0]);
             foreach (var child in _children)
-                foreach (DataRow line in _company.Query("SELECT * FROM " + Company.Name("@" + child) + " WHERE Code = $p0 ORDER BY LineId", code).Rows)
+                foreach (DataRow line in _company.RowsByCode(child, code, "LineId").Rows)
                     data.Child(child).Add().Load(line);
             return data;
         }
@@ -62,8 +62,8 @@ namespace SAPbobsCOM {
         private static Exception NotFound(object code) => new InvalidOperationException("No matching records found (Code '" + code + "')");
 
         private void Remove(object code) {
-            foreach (var child in _children) _company.Execute("DELETE FROM " + Company.Name("@" + child) + " WHERE Code = $p0", code);
-            if (_company.Execute("DELETE FROM " + Company.Name("@" + _table) + " WHERE Code = $p0", code) == 0) throw NotFound(code);
+            foreach (var child in _children) _company.DeleteByCode(child, code);
+            if (_company.DeleteByCode(_table, code) == 0) throw NotFound(code);
         }
 
         private void Save(GeneralData data) {
