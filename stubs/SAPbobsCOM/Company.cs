@@ -144,26 +144,23 @@ namespace SAPbobsCOM {
 
         public void MoveNext() { _position++; }
 
-        public Fields Fields => new Fields(_rows.Columns.Cast<DataColumn>().Select(c => new Field(c.ColumnName, EoF ? null : _rows.Rows[_position][c])), false);
+        public Fields Fields => new Fields(_rows.Columns.Cast<DataColumn>().Select(c => new Field(c.ColumnName, EoF ? null : _rows.Rows[_position][c])));
     }
 
     public class Fields {
         private readonly List<Field> _fields;
-        private readonly bool _addMissing;
 
-        internal Fields(IEnumerable<Field> fields, bool addMissing) {
+        internal Fields(IEnumerable<Field> fields) {
             _fields = fields.ToList();
-            _addMissing = addMissing;
         }
 
         public int Count => _fields.Count;
 
-        /// <summary>By position or by name; a user table's fields are made as they are named.</summary>
+        /// <summary>By position or by name; an unknown name throws.</summary>
         public Field Item(object index) {
             if (index is int position) return _fields[position];
             var field = _fields.FirstOrDefault(f => string.Equals(f.Name, Convert.ToString(index), StringComparison.OrdinalIgnoreCase));
-            if (field == null && !_addMissing) throw new ArgumentException("Invalid field name '" + index + "'");
-            if (field == null) _fields.Add(field = new Field(Convert.ToString(index), ""));
+            if (field == null) throw new ArgumentException("Invalid field name '" + index + "'");
             return field;
         }
 
@@ -193,8 +190,11 @@ namespace SAPbobsCOM {
         }
     }
 
+    /// <summary>A user table's own fields: its columns but for Code and Name.</summary>
     public class UserFields {
-        public Fields Fields { get; } = new Fields(new Field[0], true);
+        internal UserFields(IEnumerable<string> names) { Fields = new Fields(names.Select(name => new Field(name, ""))); }
+
+        public Fields Fields { get; }
     }
 
     /// <summary>One row of a user table: Code, Name and its user fields.</summary>
@@ -205,11 +205,13 @@ namespace SAPbobsCOM {
         internal UserTable(Company company, string table) {
             _company = company;
             _table = table;
+            UserFields = new UserFields(company.Query("SELECT name FROM pragma_table_info($p0)", "@" + table).Rows.Cast<DataRow>()
+                .Select(row => Convert.ToString(row[0])).Where(name => name != "Code" && name != "Name"));
         }
 
         public string Code { get; set; } = "";
         public string Name { get; set; } = "";
-        public UserFields UserFields { get; } = new UserFields();
+        public UserFields UserFields { get; }
 
         public int Add() {
             try {
