@@ -18,6 +18,7 @@ Public Class frmConnectToCompany
             oCompany.UserName = txtCompanyUserName.Text
             oCompany.Password = txtCompanyPassword.Text
 
+            DbRes = New System.Resources.ResourceManager("SqlServer", Me.GetType.Assembly)
             ' The Case strings must match the designer items exactly. With nothing selected,
             ' SelectedItem is Nothing and falls to Case Else.
             Select Case cmbDBType.SelectedItem
@@ -25,8 +26,8 @@ Public Class frmConnectToCompany
                     oCompany.DbServerType = SAPbobsCOM.BoDataServerTypes.dst_DB_2
                 Case "HANADB"
                     oCompany.DbServerType = SAPbobsCOM.BoDataServerTypes.dst_HANADB
-                    ' Only HANA switches DbRes to the "Hana" resources; other types leave DbRes as
-                    ' it was.
+                    ' Only HANA switches DbRes to the "Hana" resources; other types use the
+                    ' "SqlServer" ones.
                     DbRes = New System.Resources.ResourceManager("Hana", Me.GetType.Assembly)
                 Case "MAXDB"
                     oCompany.DbServerType = SAPbobsCOM.BoDataServerTypes.dst_MAXDB

@@ -236,7 +236,8 @@ Public Class frmUdoMigration
             oChildren = pGeneralData.Child(pData.ChildTable)
 
             For i = 0 To pData.Data.Rows.Count - 1
-                If pCode = pData.Data.Rows(i).Item("Code") Then
+                ' Rows with an empty Code are skipped.
+                If Not IsDBNull(pData.Data.Rows(i).Item("Code")) AndAlso pCode = pData.Data.Rows(i).Item("Code") Then
                     Dim oChild As SAPbobsCOM.GeneralData = oChildren.Add()
 
                     For c = 0 To pData.Data.Columns.Count - 1
@@ -267,9 +268,10 @@ Public Class frmUdoMigration
             Next
 
         Catch ex As Exception
-            ' Any error here skips the remaining child rows for this parent. The parent is still
-            ' added with the children already attached.
+            ' The error goes on to the caller, so the parent is not added with part of its
+            ' children.
             LogAndShowError("ProcessUdoMigration. Error. " & ex.Message & ". Row " & i, ex)
+            Throw
         End Try
     End Sub
 
@@ -291,7 +293,9 @@ Public Class frmUdoMigration
             cmbChildTable.DataSource = dt
             cmbChildTable.DisplayMember = "TableName"
         Catch ex As Exception
-            Log.LogError("LoadData", ex)
+            ' The previous UDO's child tables are not kept, so none of them can be mapped.
+            cmbChildTable.DataSource = Nothing
+            LogAndShowError("LoadData", ex)
         End Try
     End Sub
 End Class

@@ -176,53 +176,51 @@ Public Class frmUdoMigrationUpdate
                 Dim oGeneralParams As SAPbobsCOM.GeneralDataParams
                 Dim oGeneralData As SAPbobsCOM.GeneralData
 
-                'Get record
-                oGeneralParams = oGeneralService.GetDataInterface(SAPbobsCOM.GeneralServiceDataInterfaces.gsGeneralDataParams)
+                ' Each record is read, changed and saved separately; a failure marks only this row
+                ' and the loop goes on.
+                Try
+                    'Get record
+                    oGeneralParams = oGeneralService.GetDataInterface(SAPbobsCOM.GeneralServiceDataInterfaces.gsGeneralDataParams)
 
-                ' Column 0 must hold the record code: it loads the record before any property is
-                ' set, so no other column may come first.
-                For col As Integer = 0 To pData.Data.Columns.Count - 1
-                    'Set key
-                    If col = 0 Then
-                        oGeneralParams.SetProperty("Code", CStr(pData.Data.Rows(row)(col)))
-                        ' If this lookup throws, the outer handler ends the loop and no later rows
-                        ' are processed or marked.
-                        oGeneralData = oGeneralService.GetByParams(oGeneralParams)
-                    End If
+                    ' Column 0 must hold the record code: it loads the record before any property is
+                    ' set, so no other column may come first.
+                    For col As Integer = 0 To pData.Data.Columns.Count - 1
+                        'Set key
+                        If col = 0 Then
+                            oGeneralParams.SetProperty("Code", CStr(pData.Data.Rows(row)(col)))
+                            oGeneralData = oGeneralService.GetByParams(oGeneralParams)
+                        End If
 
-                    ' Columns whose name starts with "#" are never written, and "Code" is not
-                    ' rewritten because it is the lookup key.
-                    If Not pData.Data.Columns(col).ColumnName.Substring(0, 1) = "#" And Not pData.Data.Columns(col).ColumnName = "Code" Then
-                        Dim oValOfProperty As Object = oGeneralData.GetProperty(pData.Data.Columns(col).ColumnName)
+                        ' Columns whose name starts with "#" are never written, and "Code" is not
+                        ' rewritten because it is the lookup key.
+                        If Not pData.Data.Columns(col).ColumnName.Substring(0, 1) = "#" And Not pData.Data.Columns(col).ColumnName = "Code" Then
+                            Dim oValOfProperty As Object = oGeneralData.GetProperty(pData.Data.Columns(col).ColumnName)
 
-                        ' Empty cells leave the stored value unchanged, so a blank cell cannot
-                        ' clear a field.
-                        If Not IsDBNull(pData.Data.Rows(row)(col)) Then
-                            ' The target type comes from the current value on the record; for
-                            ' example, a cell read as 5.0 going to an Int32 field is sent as 5.
-                            Dim oDataType As String = oValOfProperty.GetType().ToString()
+                            ' Empty cells leave the stored value unchanged, so a blank cell cannot
+                            ' clear a field.
+                            If Not IsDBNull(pData.Data.Rows(row)(col)) Then
+                                ' The target type comes from the current value on the record; for
+                                ' example, a cell read as 5.0 going to an Int32 field is sent as 5.
+                                Dim oDataType As String = oValOfProperty.GetType().ToString()
 
-                            If oDataType = "System.Int32" Then
-                                oGeneralData.SetProperty(pData.Data.Columns(col).ColumnName, CInt(pData.Data.Rows(row)(col)))
-                            ElseIf oDataType = "System.String" Then
-                                oGeneralData.SetProperty(pData.Data.Columns(col).ColumnName, CStr(pData.Data.Rows(row)(col)))
-                            Else
-                                oGeneralData.SetProperty(pData.Data.Columns(col).ColumnName, pData.Data.Rows(row)(col))
+                                If oDataType = "System.Int32" Then
+                                    oGeneralData.SetProperty(pData.Data.Columns(col).ColumnName, CInt(pData.Data.Rows(row)(col)))
+                                ElseIf oDataType = "System.String" Then
+                                    oGeneralData.SetProperty(pData.Data.Columns(col).ColumnName, CStr(pData.Data.Rows(row)(col)))
+                                Else
+                                    oGeneralData.SetProperty(pData.Data.Columns(col).ColumnName, pData.Data.Rows(row)(col))
+                                End If
                             End If
                         End If
-                    End If
-                Next
-
-                If Not pData.Childs Is Nothing Then
-                    For child As Integer = 0 To UBound(pData.Childs)
-                        ' Each child sheet is filtered by the main row's Code.
-                        ProcessUDO_Child(oGeneralService, oGeneralData, pData.Childs(child), pData.Data.Rows(row).Item("Code"))
                     Next
-                End If
 
-                ' Each record is saved separately; a failed save marks only this row and the loop
-                ' goes on.
-                Try
+                    If Not pData.Childs Is Nothing Then
+                        For child As Integer = 0 To UBound(pData.Childs)
+                            ' Each child sheet is filtered by the main row's Code.
+                            ProcessUDO_Child(oGeneralService, oGeneralData, pData.Childs(child), pData.Data.Rows(row).Item("Code"))
+                        Next
+                    End If
+
                     oGeneralService.Update(oGeneralData)
                     ' Status rows are addressed by the same index as pData.Data, the table the
                     ' display form was bound to.
@@ -286,9 +284,9 @@ Public Class frmUdoMigrationUpdate
                 End If
             Next
         Catch ex As Exception
-            ' The error is swallowed, so the caller still saves the record with whatever child
-            ' lines were set before the failure.
+            ' The error goes on to the caller, which then does not save the record.
             LogAndShowError("ProcessUdoMigration. Error. " & ex.Message & ". Row " & row, ex)
+            Throw
         End Try
     End Sub
 
@@ -311,7 +309,9 @@ Public Class frmUdoMigrationUpdate
             cmbChildTable.DisplayMember = "TableName"
 
         Catch ex As Exception
-            Log.LogError("LoadData", ex)
+            ' The previous UDO's child tables are not kept, so none of them can be mapped.
+            cmbChildTable.DataSource = Nothing
+            LogAndShowError("LoadData", ex)
         End Try
     End Sub
 End Class

@@ -139,23 +139,23 @@ Public Class frmUdtMigration
                 For c As Integer = 0 To pData.Data.Columns.Count - 1
                     'column names starting with # are info/action columns (state, errors, etc)
                     If pData.Data.Columns(c).ColumnName.Substring(0, 1) <> "#" Then
-                        'place all system columns here (code, name,...)
-                        If Not IsDBNull(pData.Data.Rows(i).Item(c)) Then
-                            Select Case pData.Data.Columns(c).ColumnName.ToUpper
-                                Case "CODE"
-                                    oUdt.Code = pData.Data.Rows(i).Item(c)
-                                Case "NAME"
-                                    oUdt.Name = pData.Data.Rows(i).Item(c)
-                                Case Else
-                                    'these are UDF of the table
-                                    oUdt.UserFields.Fields.Item(pData.Data.Columns(c).ColumnName).Value = pData.Data.Rows(i).Item(c)
-                            End Select
-                        Else
+                        Dim oValue As Object = pData.Data.Rows(i).Item(c)
+                        If IsDBNull(oValue) Then
                             ' A null cell is written as an empty string so the value from the
                             ' previous row is not carried over.
                             Log.LogData("Null value detected in excel. Col: " & pData.Data.Columns(c).ColumnName & "Row: " & i)
-                            oUdt.UserFields.Fields.Item(pData.Data.Columns(c).ColumnName).Value = ""
+                            oValue = ""
                         End If
+                        'place all system columns here (code, name,...)
+                        Select Case pData.Data.Columns(c).ColumnName.ToUpper
+                            Case "CODE"
+                                oUdt.Code = oValue
+                            Case "NAME"
+                                oUdt.Name = oValue
+                            Case Else
+                                'these are UDF of the table
+                                oUdt.UserFields.Fields.Item(pData.Data.Columns(c).ColumnName).Value = oValue
+                        End Select
                     End If
                 Next
 

@@ -75,6 +75,8 @@ Public Class mainForm
 
         ' Add any initialization after the InitializeComponent() call.
         oMainForm = Me
+        ' The status timer raises Elapsed on this window's thread, where its label may be changed.
+        TimerStatus.SynchronizingObject = Me
         Control.CheckForIllegalCrossThreadCalls = False
     End Sub
    

@@ -68,6 +68,16 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AStatusMessageIsClearedOnTheWindowsThreadWhenItsTimeIsUp()
+        Ui(Sub()
+               StatusBar_SetMessage("Working", MsgType.MsgInfo, 1)
+               Thread.Sleep(300)
+               Assert.Equal("Working", oMainForm.lblstatus.Text)
+           End Sub)
+        Assert.True(SpinWait.SpinUntil(Function() oMainForm.lblstatus.Text = "", 5000))
+    End Sub
+
+    <Fact>
     Public Sub DisconnectGoesBackToNotConnected()
         Dim sServer As String = NewDemoCompany()
         Ui(Sub()

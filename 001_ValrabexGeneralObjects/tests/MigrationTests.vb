@@ -67,7 +67,7 @@ Public Class MigrationTests
     End Sub
 
     <Fact>
-    Public Sub UdoUpdateDataChangesObjectsByCodeAndReportsAMissingCode()
+    Public Sub UdoUpdateDataChangesObjectsByCodeAndMarksTheRowsItCannotUpdate()
         Dim sServer As String = NewDemoCompany()
         Ui(Sub()
                Connect(sServer)
@@ -78,9 +78,12 @@ Public Class MigrationTests
 
                oForm.btnProcess.PerformClick()
 
-               Assert.Equal("LightGreen Ok", Marks(Results.dataGV)(0))
-               Assert.StartsWith("Error. ", oMainForm.lblstatus.Text)
-               Assert.Contains("I999", oMainForm.lblstatus.Text)
+               Dim sMarks As String() = Marks(Results.dataGV)
+               Assert.Equal("LightGreen Ok", sMarks(0))
+               Assert.Equal("OrangeRed No matching records found (Code 'I999')", sMarks(1))
+               ' I002's child line has a quantity that is no number: I002 is not saved at all.
+               Assert.StartsWith("OrangeRed ", sMarks(2))
+               Assert.NotEqual("OrangeRed ", sMarks(2))
                Assert.Equal({"I001|Shirt v2|Cotton|11", "I002|Boot|Leather|4"}, Rows("VALX_ITEMS", "Code,Name,U_Text,U_Qty"))
                Assert.Equal({"I001|1|Small v2|30", "I001|2|Large v2|70", "I001|3|XL|90", "I002|1|Size 42|4"}, Rows("VALX_ITEMLINES", "Code,LineId,U_Text,U_Qty"))
            End Sub)
@@ -99,8 +102,9 @@ Public Class MigrationTests
                oForm.btnProcess.PerformClick()
 
                Assert.NotEqual(0, oCompany.GetLastErrorCode)
-               Assert.Equal({"LightGreen Ok", "OrangeRed " & oCompany.GetLastErrorCode & "-" & oCompany.GetLastErrorDescription, "LightGreen Ok"}, Marks(Results.dataGV))
-               Assert.Equal({"N001|First|Hello|1", "N002|Second|World|2", "N003|Third|Foo|3", "N004|Fourth||5"}, Rows("VALX_NOTES", "Code,Name,U_Text,U_Qty"))
+               Assert.Equal({"LightGreen Ok", "OrangeRed " & oCompany.GetLastErrorCode & "-" & oCompany.GetLastErrorDescription, "LightGreen Ok", "LightGreen Ok"}, Marks(Results.dataGV))
+               ' N005 has no Name, N004 no U_Text: both are added with those fields empty.
+               Assert.Equal({"N001|First|Hello|1", "N002|Second|World|2", "N003|Third|Foo|3", "N004|Fourth||5", "N005||Bar|6"}, Rows("VALX_NOTES", "Code,Name,U_Text,U_Qty"))
            End Sub)
     End Sub
 
