@@ -109,6 +109,9 @@ namespace SAPbobsCOM {
         internal DataTable RowsByCode(string table, object code, string orderBy = null) =>
             Query("SELECT * FROM " + Name("@" + table) + " WHERE Code = $p0" + (orderBy == null ? "" : " ORDER BY " + Name(orderBy)), code);
 
+        /// <summary>The columns of the table "@" + table: a row each, with its name and declared type.</summary>
+        internal DataTable Columns(string table) => Query("SELECT name, type FROM pragma_table_info($p0)", "@" + table);
+
         internal int DeleteByCode(string table, object code) => Execute("DELETE FROM " + Name("@" + table) + " WHERE Code = $p0", code);
 
         /// <summary>Runs the statements as one transaction.</summary>
@@ -205,7 +208,7 @@ namespace SAPbobsCOM {
         internal UserTable(Company company, string table) {
             _company = company;
             _table = table;
-            UserFields = new UserFields(company.Query("SELECT name FROM pragma_table_info($p0)", "@" + table).Rows.Cast<DataRow>()
+            UserFields = new UserFields(company.Columns(table).Rows.Cast<DataRow>()
                 .Select(row => Convert.ToString(row[0])).Where(name => name != "Code" && name != "Name"));
         }
 

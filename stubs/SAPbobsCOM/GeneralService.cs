@@ -96,7 +96,7 @@ namespace SAPbobsCOM {
         private readonly Dictionary<string, GeneralDataCollection> _children = new Dictionary<string, GeneralDataCollection>(StringComparer.OrdinalIgnoreCase);
 
         internal GeneralData(Company company, string table, IEnumerable<string> children) {
-            foreach (DataRow column in company.Query("SELECT name, type FROM pragma_table_info($p0)", "@" + table).Rows)
+            foreach (DataRow column in company.Columns(table).Rows)
                 Values[Convert.ToString(column[0])] = DefaultOf(Convert.ToString(column[1]).ToUpperInvariant());
             if (Values.Count == 0) throw new ArgumentException("Table '@" + table + "' not found");
             foreach (var child in children) _children[child] = new GeneralDataCollection(company, child);
