@@ -11,7 +11,7 @@ Module mainModule
     Public gLicensed As Boolean
     Friend WithEvents TimerStatus As New Timers.Timer
 
-    Public gExcelVer As ExcelVer = 12
+    Public gExcelVer As ExcelVer = ExcelVer.Excel12
 
     Public Enum MsgType
         MsgError = 0
