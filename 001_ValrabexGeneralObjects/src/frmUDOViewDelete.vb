@@ -14,7 +14,7 @@ Public Class frmUdoViewDelete
     Dim oSelectedChild As String = ""
 
 
-    Private Sub frmUdoMigration_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmUdoViewDelete_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         LoadUDOs()
     End Sub
 

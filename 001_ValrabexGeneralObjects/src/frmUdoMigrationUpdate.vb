@@ -3,7 +3,7 @@ Public Class frmUdoMigrationUpdate
     Private oData As importUdoVO
 
 
-    Private Sub frmUdoMigration_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUdoMigrationUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadData()
     End Sub
 

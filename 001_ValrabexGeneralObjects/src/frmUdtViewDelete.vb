@@ -3,7 +3,7 @@ Imports SAPbobsCOM
 Public Class frmUdtViewDelete
     Dim oSelectedUDT As String = ""
 
-    Private Sub frmUdoMigration_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmUdtViewDelete_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         LoadUDTs()
     End Sub
 

@@ -13,9 +13,9 @@ Public Class mainForm
 
     End Sub
 
-    Private Sub ExitToolsStripMenuItem_Click(ByVal sender As System.Object, _
-                                             ByVal e As System.EventArgs) _
-                                             Handles ExitToolStripMenuItem.Click
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, _
+                                            ByVal e As System.EventArgs) _
+                                            Handles ExitToolStripMenuItem.Click
         ' Closing the main window first closes its MDI children, then ends the program.
         Me.Close()
     End Sub
@@ -36,7 +36,7 @@ Public Class mainForm
         Me.LayoutMdi(MdiLayout.Cascade)
     End Sub
 
-    Private Sub TileVerticleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TileVerticalToolStripMenuItem.Click
+    Private Sub TileVerticalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TileVerticalToolStripMenuItem.Click
         Me.LayoutMdi(MdiLayout.TileVertical)
     End Sub
 
