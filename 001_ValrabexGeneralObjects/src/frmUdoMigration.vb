@@ -116,7 +116,7 @@ Public Class frmUdoMigration
     End Sub
 
     Private Sub DoMigrate()
-        Dim oLOader As New Loaders
+        Dim oLoader As New Loaders
 
         Dim i As Integer
         Try
@@ -140,12 +140,12 @@ Public Class frmUdoMigration
                     oChildVO.FileName = ListV.Items(i).Text
                     oChildVO.SheetName = ListV.Items(i).SubItems(ColFromSheet.Index).Text
 
-                    oChildVO.Data = oLOader.LoadExcel(gExcelVer, oChildVO.FileName, oChildVO.SheetName).Data
+                    oChildVO.Data = oLoader.LoadExcel(gExcelVer, oChildVO.FileName, oChildVO.SheetName).Data
                     ' This clears only the local reference. The array still holds the child.
                     oChildVO = Nothing
                 Else
                     oData.UDOCode = ListV.Items(i).SubItems(ColToUDO.Index).Text
-                    oData.Data = oLOader.LoadExcel(gExcelVer, ListV.Items(i).Text, ListV.Items(i).SubItems(ColFromSheet.Index).Text).Data
+                    oData.Data = oLoader.LoadExcel(gExcelVer, ListV.Items(i).Text, ListV.Items(i).SubItems(ColFromSheet.Index).Text).Data
                     ' The display form is bound to the same DataTable, so SetRowStatus(i) marks
                     ' the main-sheet row with index i.
                     oData.frmDisplay = New frmDisplayExcelData

@@ -9,8 +9,8 @@ Public Class frmUdoMigrationUpdate
 
     Private Sub LoadData()
         Try
-            Dim NData As New dataLoaders
-            Dim dt As DataTable = NData.LoadUdos
+            Dim oLoader As New dataLoaders
+            Dim dt As DataTable = oLoader.LoadUdos
 
             cmbUdo.DataSource = dt
             cmbUdo.DisplayMember = "Code"
@@ -49,10 +49,10 @@ Public Class frmUdoMigrationUpdate
     End Sub
 
     Private Sub LoadSheets()
-        Dim sLoad As New Lorsavel.Loaders
+        Dim oLoader As New Lorsavel.Loaders
 
         Try
-            Dim dt As DataTable = sLoad.GetExcelSheets(Lorsavel.ExcelConnStrings.ExcelVer.Excel12, txtFile.Text, True).Data
+            Dim dt As DataTable = oLoader.GetExcelSheets(Lorsavel.ExcelConnStrings.ExcelVer.Excel12, txtFile.Text, True).Data
 
             cmbSheetName.DataSource = dt
             cmbSheetName.DisplayMember = "TABLE_NAME"
@@ -76,8 +76,8 @@ Public Class frmUdoMigrationUpdate
                     Return False
                 End If
             Else
-                For A As Integer = 0 To ListV.Items.Count - 1
-                    If ListV.Items(A).SubItems(ColIsChildTable.Index).Text = "False" Then
+                For i As Integer = 0 To ListV.Items.Count - 1
+                    If ListV.Items(i).SubItems(ColIsChildTable.Index).Text = "False" Then
                         StatusBar_SetMessage("Only one UDO main table can be migrated in a process.", MsgType.MsgError, 5000)
                         Return False
                     End If
@@ -94,22 +94,22 @@ Public Class frmUdoMigrationUpdate
 
     Private Sub AddItem()
         Try
-            Dim iFila As New ListViewItem
-            iFila.Text = txtFile.Text
+            Dim oItem As New ListViewItem
+            oItem.Text = txtFile.Text
             ' The sheet name is read from column index 2 of the row bound in LoadSheets, so that
             ' table's column order matters.
-            iFila.SubItems.Add(cmbSheetName.SelectedItem(2).ToString)
-            iFila.SubItems.Add(cmbUdo.SelectedItem(0))
+            oItem.SubItems.Add(cmbSheetName.SelectedItem(2).ToString)
+            oItem.SubItems.Add(cmbUdo.SelectedItem(0))
 
 
             ' "None" marks a main row; the same text is stored in the child name column.
             If CStr(cmbChildTable.SelectedItem(0)) = "None" Then
-                iFila.SubItems.Add("False")
+                oItem.SubItems.Add("False")
             Else
-                iFila.SubItems.Add("True")
+                oItem.SubItems.Add("True")
             End If
-            iFila.SubItems.Add(cmbChildTable.SelectedItem(0))
-            ListV.Items.Add(iFila)
+            oItem.SubItems.Add(cmbChildTable.SelectedItem(0))
+            ListV.Items.Add(oItem)
 
         Catch ex As Exception
             LogAndShowError("btnAddData_Click", ex)
@@ -121,14 +121,14 @@ Public Class frmUdoMigrationUpdate
     End Sub
 
     Private Sub DoMigrate()
-        Dim sLoad As New Lorsavel.Loaders
+        Dim oLoader As New Lorsavel.Loaders
 
         Try
             oData = New importUdoVO
 
-            For A As Integer = 0 To ListV.Items.Count - 1
+            For i As Integer = 0 To ListV.Items.Count - 1
 
-                If ListV.Items(A).SubItems(ColIsChildTable.Index).Text = "True" Then
+                If ListV.Items(i).SubItems(ColIsChildTable.Index).Text = "True" Then
                     If oData.Childs Is Nothing Then
                         ReDim oData.Childs(0)
                     Else
@@ -139,14 +139,14 @@ Public Class frmUdoMigrationUpdate
                     oData.Childs(UBound(oData.Childs)) = New udoChildVo
 
                     With oData.Childs(UBound(oData.Childs))
-                        .ChildTable = ListV.Items(A).SubItems(ColChildTableName.Index).Text
-                        .FileName = ListV.Items(A).Text
-                        .SheetName = ListV.Items(A).SubItems(ColFromSheet.Index).Text
-                        .Data = sLoad.LoadExcel(gExcelVer, .FileName, .SheetName).Data
+                        .ChildTable = ListV.Items(i).SubItems(ColChildTableName.Index).Text
+                        .FileName = ListV.Items(i).Text
+                        .SheetName = ListV.Items(i).SubItems(ColFromSheet.Index).Text
+                        .Data = oLoader.LoadExcel(gExcelVer, .FileName, .SheetName).Data
                     End With
                 Else
-                    oData.UDOCode = ListV.Items(A).SubItems(ColToUDO.Index).Text
-                    oData.Data = sLoad.LoadExcel(gExcelVer, ListV.Items(A).Text, ListV.Items(A).SubItems(ColFromSheet.Index).Text).Data
+                    oData.UDOCode = ListV.Items(i).SubItems(ColToUDO.Index).Text
+                    oData.Data = oLoader.LoadExcel(gExcelVer, ListV.Items(i).Text, ListV.Items(i).SubItems(ColFromSheet.Index).Text).Data
                     ' The display form is opened before processing so each row can be marked as
                     ' updated or failed.
                     oData.frmDisplay = New frmDisplayExcelData
@@ -300,10 +300,10 @@ Public Class frmUdoMigrationUpdate
         Try
             ' SelectedIndex is -1 while the list is rebound.
             If cmbUdo.SelectedIndex < 0 Then Exit Sub
-            Dim ndata As New dataLoaders
+            Dim oDataLoader As New dataLoaders
 
             ' The child table list is reloaded for each UDO, replacing the previous choice.
-            Dim dt As DataTable = ndata.LoadUdoChildTables(cmbUdo.SelectedItem(0))
+            Dim dt As DataTable = oDataLoader.LoadUdoChildTables(cmbUdo.SelectedItem(0))
 
             cmbChildTable.DataSource = dt
             cmbChildTable.DisplayMember = "TableName"

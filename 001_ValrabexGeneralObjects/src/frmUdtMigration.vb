@@ -53,10 +53,10 @@ Public Class frmUdtMigration
     End Sub
 
     Private Sub LoadSheets()
-        Dim oEx As New Lorsavel.Loaders
+        Dim oLoader As New Lorsavel.Loaders
 
         Try
-            Dim oSheets As DataTable = oEx.GetExcelSheets(ExcelVer.Excel12, txtFile.Text, True).Data
+            Dim oSheets As DataTable = oLoader.GetExcelSheets(ExcelVer.Excel12, txtFile.Text, True).Data
 
             cmbSheetName.DataSource = oSheets
             cmbSheetName.DisplayMember = "TABLE_NAME"
@@ -94,7 +94,7 @@ Public Class frmUdtMigration
     End Sub
 
     Private Sub DoMigrate()
-        Dim oEx As New Lorsavel.Loaders
+        Dim oLoader As New Lorsavel.Loaders
 
         Try
             ' One importUdtVO is shared by all list items, but each item gets its own display
@@ -105,7 +105,7 @@ Public Class frmUdtMigration
                 ' Subitems are read by column index, so the column order here must match the order
                 ' AddItem adds them.
                 oData.TableName = ListV.Items(i).SubItems(ColToTable.Index).Text
-                oData.Data = oEx.LoadExcel(gExcelVer, ListV.Items(i).Text, ListV.Items(i).SubItems(ColFromSheet.Index).Text).Data
+                oData.Data = oLoader.LoadExcel(gExcelVer, ListV.Items(i).Text, ListV.Items(i).SubItems(ColFromSheet.Index).Text).Data
                 oData.frmDisplay = New frmDisplayExcelData
                 oData.frmDisplay.MdiParent = Me.MdiParent
                 oData.frmDisplay.SetDataSource(oData.Data)
