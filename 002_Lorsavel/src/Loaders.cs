@@ -11,8 +11,8 @@ namespace Lorsavel {
             try {
                 // A missing file returns a failed result with a message but no exception.
                 if (File.Exists(pFile)) {
-                    var conStr = new ExcelConnStrings();
-                    var connStr = conStr.GetConnectionString(pVer, pFile);
+                    var connStrings = new ExcelConnStrings();
+                    var connStr = connStrings.GetConnectionString(pVer, pFile);
 
                     var excelConn = new OleDbConnection(connStr);
 
@@ -58,10 +58,9 @@ namespace Lorsavel {
         public LoadExcelObject GetExcelSheets(ExcelConnStrings.ExcelVer pVer, string pFile, bool pReplaceSheetChars = false) {
             var result = new LoadExcelObject();
             try {
-                var fileExists = File.Exists(pFile);
-                if (fileExists) {
-                    var conStr = new ExcelConnStrings();
-                    var connStr = conStr.GetConnectionString(pVer, pFile);
+                if (File.Exists(pFile)) {
+                    var connStrings = new ExcelConnStrings();
+                    var connStr = connStrings.GetConnectionString(pVer, pFile);
 
                     var excelConn = new OleDbConnection(connStr);
                     excelConn.Open();
@@ -70,10 +69,9 @@ namespace Lorsavel {
                     // TABLE_NAME.
                     result.Data = excelConn.GetSchema("Tables");
                     if (pReplaceSheetChars) {
-                        var res = result;
-                        var resData = res.Data;
-                        ReplaceCharactersSheets(ref resData);
-                        res.Data = resData;
+                        var sheets = result.Data;
+                        ReplaceCharactersSheets(ref sheets);
+                        result.Data = sheets;
                     }
 
                     excelConn.Close();
@@ -97,17 +95,17 @@ namespace Lorsavel {
         private void ReplaceCharactersSheets(ref DataTable pTable) {
             try {
                 foreach (DataRow row in pTable.Rows) {
-                    var table1 = row["TABLE_NAME"].ToString();
+                    var tableName = row["TABLE_NAME"].ToString();
 
                     // An empty TABLE_NAME makes Substring throw; the catch rethrows, and
                     // GetExcelSheets then reports failure.
-                    if (table1.Substring(0, 1) == "'") table1 = table1.Substring(1, table1.Length - 1);
-                    if (table1.Substring(table1.Length - 1, 1) == "'") table1 = table1.Substring(0, table1.Length - 1);
+                    if (tableName.Substring(0, 1) == "'") tableName = tableName.Substring(1, tableName.Length - 1);
+                    if (tableName.Substring(tableName.Length - 1, 1) == "'") tableName = tableName.Substring(0, tableName.Length - 1);
                     // Quotes come off before "$", so "'My Sheet$'" becomes "My Sheet", the form
                     // LoadExcel expects.
-                    if (table1.Substring(table1.Length - 1, 1) == "$") table1 = table1.Substring(0, table1.Length - 1);
+                    if (tableName.Substring(tableName.Length - 1, 1) == "$") tableName = tableName.Substring(0, tableName.Length - 1);
 
-                    row["TABLE_NAME"] = table1;
+                    row["TABLE_NAME"] = tableName;
                 }
             } catch (Exception ex) {
                 throw ex;
